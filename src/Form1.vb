@@ -431,7 +431,7 @@ Public Class Form1
         ' Timer gives the seconds since midnight, so tr counts hundredths of a second, and its
         ' remainder serves as the random index. Example: Timer 100.5 with 22 entries gives 10050
         ' Mod 21 = 12.
-        Dim tr As Single = Timer * 100
+        Dim tr As Single = DateAndTime.Timer * 100
         tr = Fix(CSng(tr))
         Dim zu As Integer = tr Mod rnd
         If zu = -1 Then
