@@ -627,13 +627,15 @@ Public Class Form1
         RtfSpielbrett.SelectionStart = OffSet
     End Sub
     Private Sub RtfSpielbrett_TextChanged(sender As Object, e As EventArgs) Handles RtfSpielbrett.TextChanged
-        ' This runs on every board text change, including each swap and the clearing after a win.
+        ' This runs on every board text change, and counts each swap. SpielStart turns false before
+        ' the board is cleared after a win, so the clearing is not counted.
         ' In GotFocus, SpielStart turns true only after the board is dealt, so that deal is
         ' neither counted nor taken as a win.
         If SpielStart Then
 
             Versuch = Versuch + 1
             If RtfSpielbrett.Text.Contains(LösungswortInSilbenform) Then
+                SpielStart = False
                 RtfSpielbrett.Text = ""
                 Snd("gewonnen.wav")
                 Rtf.Text = "Herzlichen Glückwunsch. Du hast gewonnen." & vbCrLf &

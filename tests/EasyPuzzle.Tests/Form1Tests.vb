@@ -128,6 +128,7 @@ Public Class Form1Tests
             Dim Ziel = Silben(Text, 2)
             ' Brings each block of the proverb in turn to its place, moving it left block by block.
             Dim Pos = 0
+            Dim Züge = 0
             For I = 0 To Ziel.Count - 1
                 Dim J = Liste.IndexOf(Ziel(I), I)
                 While Pos < J
@@ -138,11 +139,13 @@ Public Class Form1Tests
                     Taste(Brett, Keys.Control Or Keys.Left)
                     Liste.Reverse(Pos - 1, 2)
                     Pos -= 1
+                    Züge += 1
                 End While
             Next
             Assert.Equal("", Brett.Text)
             Assert.StartsWith("Herzlichen Glückwunsch. Du hast gewonnen.", F.Rtf.Text)
             Assert.Contains(Text, F.Rtf.Text)
+            Assert.Matches("Anzahl Versuche " & Züge & "\s", F.Rtf.Text)
         End Using
     End Sub
 
