@@ -64,6 +64,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Töne_LiegenBeimProgramm()
+        Dim Ordner = AppDomain.CurrentDomain.BaseDirectory
+        For Each Datei In {"kontrollton.wav", "fehlerton.wav", "gewonnen.wav"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(Ordner, Datei)), Datei)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Eingabetaste_TeiltBlöckeDerStufeAus()
         Using F = Starten()
             Dim Liste = Austeilen(F, 2)
