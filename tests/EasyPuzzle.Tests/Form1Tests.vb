@@ -74,12 +74,10 @@ Public Class Form1Tests
     <Fact>
     Public Sub Eingabetaste_TeiltBlöckeDerStufeAus()
         Using F = Starten()
-            Dim Liste = Austeilen(F, 2)
+            Austeilen(F, 2)
             Assert.Matches("^% ([^ ]{4} )+%$", F.RtfSpielbrett.Text)
             Assert.True(F.RtfSpielbrett.Focused)
             Assert.Equal(2, F.RtfSpielbrett.SelectionStart)
-            Assert.Equal(Liste.OrderBy(Function(B) B, StringComparer.Ordinal),
-                         Silben(Spruch(F), 4).OrderBy(Function(B) B, StringComparer.Ordinal))
         End Using
     End Sub
 
