@@ -427,10 +427,10 @@ Public Class Form1
 
 
     Private Sub RateStringExtrahieren()
-        Dim rnd As Integer = (Block.Count) - 1
+        Dim rnd As Integer = (Block.Count)
         ' Timer gives the seconds since midnight, so tr counts hundredths of a second, and its
         ' remainder serves as the random index. Example: Timer 100.5 with 22 entries gives 10050
-        ' Mod 21 = 12.
+        ' Mod 22 = 18.
         Dim tr As Single = DateAndTime.Timer * 100
         tr = Fix(CSng(tr))
         Dim zu As Integer = tr Mod rnd
@@ -520,6 +520,7 @@ Public Class Form1
 
 
     Private Sub RtfSpielbrett_GotFocus(sender As Object, e As EventArgs) Handles RtfSpielbrett.GotFocus
+        SpielStart = False
         Versuch = 0
         Stufe = LstStufe.SelectedIndex + 2
         ' With no list item selected the index is -1, and this falls back to level 2.
@@ -629,8 +630,8 @@ Public Class Form1
     Private Sub RtfSpielbrett_TextChanged(sender As Object, e As EventArgs) Handles RtfSpielbrett.TextChanged
         ' This runs on every board text change, and counts each swap. SpielStart turns false before
         ' the board is cleared after a win, so the clearing is not counted.
-        ' In GotFocus, SpielStart turns true only after the board is dealt, so that deal is
-        ' neither counted nor taken as a win.
+        ' GotFocus turns SpielStart false before the board is dealt and true only after it, so
+        ' that deal is neither counted nor taken as a win, whichever control had the focus.
         If SpielStart Then
 
             Versuch = Versuch + 1
