@@ -351,7 +351,7 @@ Public Class Form1
         Auswahl = "Rate aus insgesamt " & O.Count.ToString & " Sprüchen."
     End Sub
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        PP = Application.StartupPath.ToString
+        PP = Application.StartupPath
         ' Sound files are looked up beside the executable, so the path needs a trailing backslash.
         ' When run from that build folder, they are read from the other folder instead.
         If Not PP.EndsWith("\") Then PP = PP & "\"
@@ -432,13 +432,13 @@ Public Class Form1
         ' remainder serves as the random index. Example: Timer 100.5 with 22 entries gives 10050
         ' Mod 22 = 18.
         Dim tr As Single = DateAndTime.Timer * 100
-        tr = Fix(CSng(tr))
+        tr = Fix(tr)
         Dim zu As Integer = tr Mod rnd
         If zu = -1 Then
             zu = zu + 1
         End If
 
-        OriginalSpruch = Block(zu).ToString
+        OriginalSpruch = Block(zu)
         Tmp = OriginalSpruch
 
         Prompt = ""
