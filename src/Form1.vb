@@ -384,11 +384,9 @@ Public Class Form1
     ''' </summary>
     Private Sub Konvert()
         Dim zeile As String = ""
-        Dim ab As String = "00"
 
         Dim Quelldatei As String = "C:\es\anwenderdaten\editor\sprüche.txt"
         Dim Zieldatei As String = Quelldatei & ".txt"
-        Dim Rest As String = ""
         Using reader As New StreamReader(Quelldatei)
             Using writer As New StreamWriter(Zieldatei)
                 Do
@@ -410,9 +408,7 @@ Public Class Form1
     End Sub
 
     Private Sub LstStufe_KeyDown(sender As Object, e As KeyEventArgs) Handles LstStufe.KeyDown
-        Dim kc As Keys = e.KeyData
-
-        Select Case kc
+        Select Case e.KeyData
             Case System.Windows.Forms.Keys.Return, System.Windows.Forms.Keys.Space
                 ' List index 0 is level 2, so the list text "Silbenlänge 2" matches the block
                 ' length. RateStringExtrahieren focuses the board, and its GotFocus draws a
@@ -427,13 +423,12 @@ Public Class Form1
 
 
     Private Sub RateStringExtrahieren()
-        Dim rnd As Integer = (Block.Count)
         ' Timer gives the seconds since midnight, so tr counts hundredths of a second, and its
         ' remainder serves as the random index. Example: Timer 100.5 with 22 entries gives 10050
         ' Mod 22 = 18.
         Dim tr As Single = DateAndTime.Timer * 100
         tr = Fix(tr)
-        Dim zu As Integer = tr Mod rnd
+        Dim zu As Integer = tr Mod Block.Count
         If zu = -1 Then
             zu = zu + 1
         End If
@@ -487,8 +482,7 @@ Public Class Form1
     Dim Teil As Array
 
     Private Sub Rtf_KeyDown(sender As Object, e As KeyEventArgs) Handles Rtf.KeyDown
-        Dim kc As Keys = e.KeyData
-        Select Case kc
+        Select Case e.KeyData
             Case Keys.Escape
                 ' Only the welcome text contains "(©)", so Escape exits from the welcome screen
                 ' and otherwise returns to it.
