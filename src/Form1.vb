@@ -409,7 +409,7 @@ Public Class Form1
 
     Private Sub LstStufe_KeyDown(sender As Object, e As KeyEventArgs) Handles LstStufe.KeyDown
         Select Case e.KeyData
-            Case System.Windows.Forms.Keys.Return, System.Windows.Forms.Keys.Space
+            Case Keys.Return, Keys.Space
                 ' List index 0 is level 2, so the list text "Silbenlänge 2" matches the block
                 ' length. RateStringExtrahieren focuses the board, and its GotFocus draws a
                 ' proverb again.
@@ -538,7 +538,7 @@ Public Class Form1
         Select Case e.KeyData
 
 
-            Case System.Windows.Forms.Keys.Left
+            Case Keys.Left
                 e.SuppressKeyPress = True
 
 
@@ -549,7 +549,7 @@ Public Class Form1
                 End If
                 OffSet = OffSet - (Stufe + 1)
                 Snd("kontrollton.wav")
-            Case System.Windows.Forms.Keys.Right
+            Case Keys.Right
                 e.SuppressKeyPress = True
 
 
@@ -564,7 +564,7 @@ Public Class Form1
                 OffSet = OffSet + (Stufe + 1)
                 Snd("kontrollton.wav")
 
-            Case System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Left
+            Case Keys.Control Or Keys.Left
                 e.SuppressKeyPress = True
 
 
@@ -586,7 +586,7 @@ Public Class Form1
                 RtfSpielbrett.Text = Prompt
                 Snd("kontrollton.wav")
 
-            Case System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Right
+            Case Keys.Control Or Keys.Right
                 e.SuppressKeyPress = True
 
 
@@ -609,7 +609,7 @@ Public Class Form1
                 Snd("kontrollton.wav")
 
 
-            Case System.Windows.Forms.Keys.Escape
+            Case Keys.Escape
                 Application.Exit()
 
             Case Else
